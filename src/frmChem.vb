@@ -778,8 +778,9 @@ Public Class frmChem
     Private Sub mnuPrintChem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintChem.Click
         Try
             If Me.prtChemDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' TransferChemsFromGrid reloads from the file first, so the printed list is what
-                ' the file holds.
+                ' The list is written to the file first, because TransferChemsFromGrid reloads
+                ' the table from it.
+                ReWriteDataBase()
                 TransferChemsFromGrid()
                 frmCollect.g_strTemp = ChemInfoToString()
                 frmCollect.g_blnPrintingChems = True
@@ -1533,6 +1534,7 @@ Public Class frmChem
 
     Private Sub mnuPPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPPreview.Click, tsbPntPreview.Click
         Try
+            ReWriteDataBase()
             TransferChemsFromGrid()
             frmCollect.g_strTemp = ChemInfoToString()
             frmCollect.g_blnPrintingChems = True
@@ -1919,6 +1921,7 @@ Public Class frmChem
     Private Sub PrintToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripButton.Click
         Try
             If Me.prtChemDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                ReWriteDataBase()
                 TransferChemsFromGrid()
                 frmCollect.g_strTemp = ChemInfoToString()
                 frmCollect.g_blnPrintingChems = True
