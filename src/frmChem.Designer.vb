@@ -424,6 +424,7 @@ Partial Class frmChem
         Me.HazPlanDataGridView.Location = New System.Drawing.Point(16, 209)
         Me.HazPlanDataGridView.MultiSelect = False
         Me.HazPlanDataGridView.Name = "HazPlanDataGridView"
+        Me.HazPlanDataGridView.ReadOnly = True
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.ControlDark
         DataGridViewCellStyle3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -444,8 +444,8 @@ Public Class frmChem
     End Sub
 
     ''' <summary>
-    ''' Acts only when exactly one row is selected. After confirmation, the grid row is removed,
-    ''' which also deletes the bound DataRow; this is why other loops skip rows in the Deleted
+    ''' Acts only when exactly one row is selected. After confirmation, the bound DataRow is
+    ''' deleted, which also removes the grid row; this is why other loops skip rows in the Deleted
     ''' state. Then the row above is selected, or the first row if the top one was removed.
     ''' </summary>
     Private Sub DeleteSequence()
@@ -476,7 +476,7 @@ Public Class frmChem
                     End If
                 Next i
                 'delete record from dataset
-                HazPlanDataGridView.Rows.RemoveAt(intDataGridIndex)
+                CType(HazPlanDataGridView.Rows(intDataGridIndex).DataBoundItem, DataRowView).Delete()
                 ShowDefaultText()
                 DeselectAllRows()
 
@@ -1000,10 +1000,10 @@ Public Class frmChem
                         Dim strSplit As String() = ParseChemLine(strLine, strFileName)
                         Dim c As Integer
                         For c = 0 To 5
-                            ' Long fields are cut to 49 characters, not 50. A 60-character name
-                            ' keeps its first 49.
+                            ' Long fields are cut to 50 characters, the width of the columns. A
+                            ' 60-character name keeps its first 50.
                             If strSplit(c).Length > 50 Then
-                                strSplit(c) = strSplit(c).Substring(0, 49)
+                                strSplit(c) = strSplit(c).Substring(0, 50)
                             End If
                         Next
 
