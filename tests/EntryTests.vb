@@ -1,22 +1,14 @@
 Imports System.Reflection
 
 Public Class EntryTests
-    Const Acetone As String = "Acetone|67-64-1|Acme|Lab B|2 l|week"
-    Const Toluene As String = "Toluene|108-88-3|Chem Co|Shed|5 l|month"
-
     <Fact>
     Public Sub AddRefusesAnEmptyNameAndADuplicateAndCutsLongFields()
         FirstStart()
         Run(Sub(f)
-                AddChem(f, Acetone.Split("|"c))
+                AddChems(f, Acetone)
                 Assert.Equal({Acetone}, GridRows(f))
                 Assert.True(f.HazPlanDataGridView.Rows(0).Selected)
-                f.btnClear.PerformClick()
-                AddChem(f, "", "1-1-1", "", "", "", "day")
-                f.btnClear.PerformClick()
-                AddChem(f, Acetone.Split("|"c))
-                f.btnClear.PerformClick()
-                AddChem(f, New String("x"c, 51), "1-1-1", "", "", "", "day")
+                AddChems(f, "|1-1-1||||day", Acetone, New String("x"c, 51) & "|1-1-1||||day")
                 Assert.Equal({Acetone, New String("x"c, 50) & "|1-1-1||||day"}, GridRows(f))
                 Assert.True(f.HazPlanDataGridView.Rows(1).Selected)
             End Sub)
@@ -27,9 +19,7 @@ Public Class EntryTests
     Public Sub UpdateDeleteAndClear()
         FirstStart()
         Run(Sub(f)
-                AddChem(f, Acetone.Split("|"c))
-                f.btnClear.PerformClick()
-                AddChem(f, Toluene.Split("|"c))
+                AddChems(f, Acetone, Toluene)
                 f.txtLoc.Text = "Store"
                 f.btnUpdate.PerformClick()
                 Assert.Equal({Acetone, "Toluene|108-88-3|Chem Co|Store|5 l|month"}, GridRows(f))
@@ -48,9 +38,7 @@ Public Class EntryTests
     Public Sub ClickAndUpDownKeysLoadTheRow()
         FirstStart()
         Run(Sub(f)
-                AddChem(f, Acetone.Split("|"c))
-                f.btnClear.PerformClick()
-                AddChem(f, Toluene.Split("|"c))
+                AddChems(f, Acetone, Toluene)
                 f.btnClear.PerformClick()
                 Dim grid As DataGridView = f.HazPlanDataGridView
                 Dim rect As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, 0, False)

@@ -49,7 +49,7 @@ Public Class FileTests
         Run(Sub(f)
                 f.WriteSpreadData(strFile)
                 Assert.False(IO.File.Exists(strFile))
-                AddChem(f, "Paint ""Red""", "", "Brush Co", "Store", "1 can", "day")
+                AddChems(f, "Paint ""Red""||Brush Co|Store|1 can|day")
                 f.WriteSpreadData(strFile)
             End Sub)
         Assert.Equal({"There is no data to export!"}, Shown)

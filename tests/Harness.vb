@@ -69,14 +69,24 @@ Module Harness
         Next
     End Sub
 
-    Friend Sub AddChem(ByVal f As frmChem, ByVal ParamArray fields() As String)
-        f.txtName.Text = fields(0)
-        f.txtCAS.Text = fields(1)
-        f.txtMfg.Text = fields(2)
-        f.txtLoc.Text = fields(3)
-        f.txtQty.Text = fields(4)
-        f.cboUnit.Text = fields(5)
-        f.btnAddNew.PerformClick()
+    Friend Const Acetone As String = "Acetone|67-64-1|Acme|Lab B|2 l|week"
+    Friend Const Toluene As String = "Toluene|108-88-3|Chem Co|Shed|5 l|month"
+
+    ''' <summary>
+    ''' For each row, six fields joined by |: Clear, fill the fields, Add.
+    ''' </summary>
+    Friend Sub AddChems(ByVal f As frmChem, ByVal ParamArray rows() As String)
+        For Each strRow As String In rows
+            Dim strFields() As String = strRow.Split("|"c)
+            f.btnClear.PerformClick()
+            f.txtName.Text = strFields(0)
+            f.txtCAS.Text = strFields(1)
+            f.txtMfg.Text = strFields(2)
+            f.txtLoc.Text = strFields(3)
+            f.txtQty.Text = strFields(4)
+            f.cboUnit.Text = strFields(5)
+            f.btnAddNew.PerformClick()
+        Next
     End Sub
 
     ''' <summary>

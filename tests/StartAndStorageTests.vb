@@ -1,8 +1,6 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class StartAndStorageTests
-    Const Acetone As String = "Acetone|67-64-1|Acme|Lab B|2 l|week"
-
     <Fact>
     Public Sub FirstStartMakesTheFileAndShowsAnEmptyList()
         FirstStart()
@@ -26,14 +24,12 @@ Public Class StartAndStorageTests
     Public Sub OkSavesTheListForTheNextStart()
         FirstStart()
         Run(Sub(f)
-                AddChem(f, Acetone.Split("|"c))
-                f.btnClear.PerformClick()
-                AddChem(f, "Toluene", "108-88-3", "Chem Co", "Shed", "5 l", "month")
+                AddChems(f, Acetone, Toluene)
                 f.btnOK.PerformClick()
             End Sub)
         Assert.Empty(Shown)
         Run(Sub(f)
-                Assert.Equal({Acetone, "Toluene|108-88-3|Chem Co|Shed|5 l|month"}, GridRows(f))
+                Assert.Equal({Acetone, Toluene}, GridRows(f))
                 Assert.Equal({1, 2}, f.HazPlanDataGridView.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells(0).Value)))
             End Sub)
     End Sub
@@ -42,7 +38,7 @@ Public Class StartAndStorageTests
     Public Sub ClosingWithChangesAsksYesNoOrCancel()
         FirstStart()
         Run(Sub(f)
-                AddChem(f, Acetone.Split("|"c))
+                AddChems(f, Acetone)
                 f.Close()
                 Assert.False(f.IsDisposed)
                 f.Close()
@@ -51,7 +47,7 @@ Public Class StartAndStorageTests
         Assert.Equal("The chemical list has changed, do you want to save your changes?", Shown(0))
         Run(Sub(f)
                 Assert.False(f.AreThereRows(""))
-                AddChem(f, Acetone.Split("|"c))
+                AddChems(f, Acetone)
                 f.Close()
             End Sub, DialogResult.Yes)
         Run(Sub(f)
