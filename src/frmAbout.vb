@@ -4,8 +4,8 @@
 Public Class frmAbout
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lblTitle As New Label
-    Friend WithEvents btnOK As New Button
+    Private ReadOnly lblTitle As New Label
+    Private ReadOnly btnOK As New Button
 
     Public Sub New()
         Me.Text = "About " & My.Application.Info.Title

@@ -26,11 +26,11 @@ Namespace Global.ADODB
         End Sub
     End Class
 
+    ''' <summary>
+    ''' SQLite takes the value as it is, so only the name and value are kept.
+    ''' </summary>
     Public Class Parameter
         Public Name As String
-        Public Type As DataTypeEnum
-        Public Direction As ParameterDirectionEnum
-        Public Size As Integer
         Public Value As Object
     End Class
 
@@ -48,7 +48,7 @@ Namespace Global.ADODB
         Public ReadOnly Parameters As New Parameters
 
         Public Function CreateParameter(ByVal name As String, ByVal type As DataTypeEnum, ByVal direction As ParameterDirectionEnum, ByVal size As Integer, ByVal value As Object) As Parameter
-            Return New Parameter With {.Name = name, .Type = type, .Direction = direction, .Size = size, .Value = value}
+            Return New Parameter With {.Name = name, .Value = value}
         End Function
 
         Public Function Execute() As Integer
