@@ -1542,7 +1542,10 @@ Public Class frmChem
             frmCollect.getOneLine(True, stringEmpty)
 
             frmCollect.ppvd.PrintPreviewControl.StartPage = 0
+            ' The preview and Print share pdChem, and each leaves its own print controller on it.
+            pdChem.PrintController = New Printing.StandardPrintController
             frmCollect.ppvd.ShowDialog()
+            pdChem.PrintController = New Printing.StandardPrintController
 
             frmCollect.g_blnPrintingChems = False
         Catch ex As Exception

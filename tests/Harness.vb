@@ -10,6 +10,11 @@ Module Harness
     ''' </summary>
     Friend Shown As New List(Of String)
     Private answers As New Queue(Of DialogResult)
+    ''' <summary>
+    ''' The window of each dialog answered. Under Mono, a dialog shown again keeps its last
+    ''' DialogResult, but it has a new window.
+    ''' </summary>
+    Private answered As New HashSet(Of IntPtr)
 
     Friend ReadOnly Property DBFile As String
         Get
@@ -57,13 +62,15 @@ Module Harness
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If frm IsNot formChem AndAlso frm.Modal AndAlso frm.Visible AndAlso frm.DialogResult = DialogResult.None Then
+            If frm IsNot formChem AndAlso frm.Modal AndAlso frm.Visible AndAlso frm.IsHandleCreated AndAlso answered.Add(frm.Handle) Then
                 If answers Is Nothing Then
                     frm.DialogResult = DialogResult.No
                     Continue For
                 End If
                 Dim fldText As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Shown.Add(If(fldText Is Nothing, frm.GetType().Name & ": " & frm.Text, CStr(fldText.GetValue(frm))))
+                ' Mono builds a preview's pages only when it paints.
+                If TypeOf frm Is PrintPreviewDialog Then CType(frm, PrintPreviewDialog).PrintPreviewControl.Refresh()
                 frm.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.OK)
             End If
         Next

@@ -37,4 +37,20 @@ Public Class PrintTests
             End Sub)
         Assert.Equal({"PrintPreviewDialog: "}, Shown)
     End Sub
+
+    <Fact>
+    Public Sub PrintAfterPreviewReachesThePrinter()
+        FirstStart()
+        Dim strFile As String = IO.Path.GetDirectoryName(DBFile) & "/printed.ps"
+        Run(Sub(f)
+                AddChems(f, Acetone)
+                f.mnuPPreview.PerformClick()
+                ' Set only now: a preview's status dialog would ask for the file's name.
+                f.pdChem.PrinterSettings.PrintToFile = True
+                f.pdChem.PrinterSettings.PrintFileName = strFile
+                f.mnuPrintChem.PerformClick()
+            End Sub)
+        Assert.Equal({"PrintPreviewDialog: ", "DialogForm: Print"}, Shown)
+        Assert.True(IO.File.Exists(strFile))
+    End Sub
 End Class
