@@ -147,6 +147,7 @@ Public Class frmChem
 
             t = dbChemCat.Tables("HazPlan")
             t.Columns("HazplanID").Properties("Default").Value = 0
+            dbChemCat.ActiveConnection.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -721,9 +722,9 @@ Public Class frmChem
             Exit Sub
         Else
             Dim strSpread As String
+            Dim swSpreadFile As StreamWriter = Nothing
             ReWriteDataBase()
             Try
-                Dim swSpreadFile As StreamWriter
                 'Need to take info from form and write to spreadsheet
                 If strAppendFileName <> "" Then
                     swSpreadFile = New StreamWriter(strAppendFileName, True)
@@ -732,8 +733,9 @@ Public Class frmChem
                         .Title = "Export to Spreadsheet"
                         .Filter = "Spreadsheet files (*.csv)|*.csv"
                         .InitialDirectory = fileFolder
-                        sfdSave.ShowDialog()
-                        strSpread = sfdSave.FileName
+                        If sfdSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                            strSpread = sfdSave.FileName
+                        End If
                         If strSpread <> "" Then
                             swSpreadFile = New StreamWriter(strSpread)
                         Else
@@ -760,6 +762,7 @@ Public Class frmChem
                 swSpreadFile.Dispose()
                 DisplaySelectedRow()
             Catch ex As Exception
+                If swSpreadFile IsNot Nothing Then swSpreadFile.Close()
                 MessageBox.Show(ex.ToString())
             End Try
         End If
@@ -870,7 +873,7 @@ Public Class frmChem
             Else
                 'Nothing is highlighted so highlight the first row in the Grid
                 KeepRowID(0)
-                HighlightGridRow(0)
+                HighlightGridRow(CInt(HazPlanDataGridView.Item(0, 0).FormattedValue))
                 TransferTextFromGridRow(0)
             End If
         Catch ex As Exception
@@ -967,6 +970,7 @@ Public Class frmChem
                                    "Chemicals exist!", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                     blnRecordsExist = True
                 Else
+                    strReader.Close()
                     Exit Sub
                 End If
             End If
@@ -1448,8 +1452,12 @@ Public Class frmChem
                         ReadChems(sr_reader, "", strFileName)
                         'Don't want to skip over information contained on this strLine, 
                         'continue to read the rest of the file.
+                    Else
+                        sr_reader.Close()
                     End If
                     Exit Sub
+                Else
+                    sr_reader.Close()
                 End If
             Else
                 If strFileName.EndsWith("csv") Then
@@ -1653,6 +1661,7 @@ Public Class frmChem
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         End Try
+        print_font.Dispose()
     End Sub
 
     Private Sub OpenToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImport.Click, OpenToolStripButton.Click
@@ -1777,14 +1786,14 @@ Public Class frmChem
 
     Private Sub ReWriteDataBase()
         'use the array colChems() to write the DataGrid chemicals to the DB
+        Dim adoCat As ADODB.Connection = Nothing
+        Dim cnnChemDB As OleDbConnection = Nothing
         Try
             Dim cChemical As ADOX.Catalog
             Dim cmdChemDB As OleDbCommand
-            Dim adoCat As ADODB.Connection
 
             ' mdb file - Connect to the database and first delete the records from the database
             ' Then populate table from the chemicalDB in memory
-            Dim cnnChemDB As OleDbConnection
             Dim dtHazPlan As System.Data.DataTable
             Dim strChemicals(5) As String
             Dim sqlInsert As String
@@ -1861,6 +1870,8 @@ Public Class frmChem
             End If
 
         Catch ex As Exception
+            If cnnChemDB IsNot Nothing Then cnnChemDB.Close()
+            If adoCat IsNot Nothing Then adoCat.Close()
             MsgBox(ex.ToString)
         End Try
     End Sub

@@ -1,9 +1,9 @@
 ' Stand-in for the ADOX library (ADO Extensions for DDL), which needs COM. Only the members that
-' the Chemical List calls: Catalog.Create makes the file of an OLE DB connection string, and
-' Tables.Append writes a table with its columns, through SQLite (Mono.Data.Sqlite). The
-' AutoIncrement property counts when it is set before the table is appended; a property set
-' afterwards, such as Default, stays on the object only, since SQLite cannot change a column of a
-' written table.
+' the Chemical List calls: Catalog.Create makes the file of an OLE DB connection string and opens
+' its ActiveConnection, and Tables.Append writes a table with its columns, through SQLite
+' (Mono.Data.Sqlite). The AutoIncrement property counts when it is set before the table is
+' appended; a property set afterwards, such as Default, stays on the object only, since SQLite
+' cannot change a column of a written table.
 Imports Mono.Data.Sqlite
 
 Namespace Global.ADOX
@@ -121,7 +121,10 @@ Namespace Global.ADOX
             Dim strFile As String = SqliteConnectionString.Substring("Data Source=".Length)
             If IO.File.Exists(strFile) Then Throw New InvalidOperationException("Database already exists: " & strFile)
             SqliteConnection.CreateFile(strFile)
-            Return Nothing
+            Dim cnn As New ADODB.Connection
+            cnn.Open(connectionString)
+            ActiveConnection = cnn
+            Return cnn
         End Function
     End Class
 

@@ -51,8 +51,14 @@ Public Class FileTests
                 Assert.False(IO.File.Exists(strFile))
                 AddChems(f, "Paint ""Red""||Brush Co|Store|1 can|day")
                 f.WriteSpreadData(strFile)
-            End Sub)
-        Assert.Equal({"There is no data to export!"}, Shown)
+                ' Exported through the dialog to the same file, then a chemical is added and the
+                ' next export is cancelled.
+                f.sfdSave.FileName = strFile
+                f.mnuSpread.PerformClick()
+                AddChems(f, Acetone)
+                f.mnuSpread.PerformClick()
+            End Sub, DialogResult.OK, DialogResult.OK, DialogResult.Cancel)
+        Assert.Equal({"There is no data to export!", "DialogForm: Export to Spreadsheet", "DialogForm: Export to Spreadsheet"}, Shown)
         Assert.Equal({"Name, CASNo., Manufacturer, Location, Quantity, Per Unit", """Paint """"Red"""""","""",""Brush Co"",""Store"",""1 can"",""day"""},
                      IO.File.ReadAllLines(strFile))
     End Sub
