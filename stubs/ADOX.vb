@@ -1,6 +1,6 @@
 ' Stand-in for the ADOX library (ADO Extensions for DDL), which needs COM. Only the members that
 ' the Chemical List calls: Catalog.Create makes the file of an OLE DB connection string and opens
-' its ActiveConnection, and Tables.Append writes a table with its columns, through SQLite
+' its ActiveConnection, on which Tables.Append writes a table with its columns, through SQLite
 ' (Mono.Data.Sqlite). The AutoIncrement property counts when it is set before the table is
 ' appended; a property set afterwards, such as Default, stays on the object only, since SQLite
 ' cannot change a column of a written table.
@@ -88,11 +88,8 @@ Namespace Global.ADOX
             For Each c As Column In table.Columns.List
                 strColumns.Add(c.Definition())
             Next
-            Using cnn As New SqliteConnection(catalog.SqliteConnectionString)
-                cnn.Open()
-                Using cmd As New SqliteCommand("CREATE TABLE [" & table.Name & "] (" & String.Join(", ", strColumns) & ")", cnn)
-                    cmd.ExecuteNonQuery()
-                End Using
+            Using cmd As New SqliteCommand("CREATE TABLE [" & table.Name & "] (" & String.Join(", ", strColumns) & ")", CType(catalog.ActiveConnection, ADODB.Connection).Sqlite)
+                cmd.ExecuteNonQuery()
             End Using
             list.Add(table)
         End Sub
@@ -105,7 +102,6 @@ Namespace Global.ADOX
     End Class
 
     Public Class Catalog
-        Friend SqliteConnectionString As String
         Public ActiveConnection As Object
         Public ReadOnly Tables As Tables
 
@@ -117,8 +113,7 @@ Namespace Global.ADOX
         ''' Makes a new, empty file; like the Jet catalog, it fails when the file already exists.
         ''' </summary>
         Public Function Create(ByVal connectionString As String) As Object
-            SqliteConnectionString = System.Data.OleDb.OleDbConnection.ToSqlite(connectionString)
-            Dim strFile As String = SqliteConnectionString.Substring("Data Source=".Length)
+            Dim strFile As String = System.Data.OleDb.OleDbConnection.ToSqlite(connectionString).Substring("Data Source=".Length)
             If IO.File.Exists(strFile) Then Throw New InvalidOperationException("Database already exists: " & strFile)
             SqliteConnection.CreateFile(strFile)
             Dim cnn As New ADODB.Connection
