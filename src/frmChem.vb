@@ -46,7 +46,7 @@ Public Class frmChem
     Friend Structure ChemInfo
         Dim intID As Integer
         Dim strName As String
-        Dim strCaseNo As String
+        Dim strCASNo As String
         Dim strManufacturer As String
         Dim strLocation As String
         Dim strAmount As String
@@ -57,7 +57,7 @@ Public Class frmChem
     ''' Only reports whether HazPlan.mdb exists in g_strDBDirectory; the file itself is made by
     ''' AddTableToDB. If an exception occurs, it is shown and the function returns False.
     ''' </summary>
-    Public Function CreateDB() As Boolean
+    Public Function DBExists() As Boolean
         Try
             Dim strCatName As String
             Dim dbFileExists As Boolean = False
@@ -82,16 +82,16 @@ Public Class frmChem
     End Function
 
     ''' <summary>
-    ''' Creates the file and its table only when CreateDB reports no file.
+    ''' Creates the file and its table only when DBExists reports no file.
     ''' </summary>
     Public Sub CreateDBOrNot(ByVal strDBName As String)
-        Dim blnNewDB As Boolean
+        Dim blnDBExists As Boolean
 
         Dim strCatName As String = Me.g_strDBDirectory & "\" & "HazPlan.mdb"
-        blnNewDB = CreateDB()
+        blnDBExists = DBExists()
 
         Try
-            If blnNewDB = False Then
+            If blnDBExists = False Then
                 AddTableToDB(strCatName)
             End If
         Catch ex As Exception
@@ -163,7 +163,7 @@ Public Class frmChem
         For i = 0 To 5000
             g_intDBID(i) = 0
         Next
-        Dim intStatsRules As Integer = 0
+        Dim intIDCount As Integer = 0
 
         Dim cmdChems As OleDbCommand
         Dim rdrChems As OleDbDataReader
@@ -175,13 +175,13 @@ Public Class frmChem
         cnnChems = New OleDbConnection(connectString)
 
         cnnChems.Open()
-        Dim sqlCreateDb As String = "SELECT HazplanID FROM HazPlan"
-        cmdChems = New OleDbCommand(sqlCreateDb, cnnChems)
+        Dim sqlSelect As String = "SELECT HazplanID FROM HazPlan"
+        cmdChems = New OleDbCommand(sqlSelect, cnnChems)
         rdrChems = cmdChems.ExecuteReader()
 
         While rdrChems.Read()
-            g_intDBID(intStatsRules) = CInt(rdrChems("HazplanID"))
-            intStatsRules = intStatsRules + 1
+            g_intDBID(intIDCount) = CInt(rdrChems("HazplanID"))
+            intIDCount = intIDCount + 1
         End While
 
         rdrChems.Close()
@@ -556,7 +556,7 @@ Public Class frmChem
                 Dim ci As New ChemInfo
                 ci.intID = CInt(r.Cells(0).Value)
                 ci.strName = CStr(r.Cells(1).Value)
-                ci.strCaseNo = CStr(r.Cells(2).Value)
+                ci.strCASNo = CStr(r.Cells(2).Value)
                 ci.strManufacturer = CStr(r.Cells(3).Value)
                 ci.strLocation = CStr(r.Cells(4).Value)
                 ci.strAmount = CStr(r.Cells(5).Value)
@@ -586,7 +586,7 @@ Public Class frmChem
                 If ci.intID > 0 Then
                     'add info for each item in Chemlist to strFullText 
                     strFullText.Append("Chemical name = ").Append(ci.strName).Append(strChemSep)
-                    strFullText.Append("CAS number = ").Append(ci.strCaseNo).Append(strChemSep)
+                    strFullText.Append("CAS number = ").Append(ci.strCASNo).Append(strChemSep)
                     strFullText.Append("Manufacturer = ").Append(ci.strManufacturer).Append(strChemSep)
                     strFullText.Append("Location = ").Append(ci.strLocation).Append(strChemSep)
                     strFullText.Append(ci.strAmount).Append("  Per  ").Append(ci.strPeriod).Append(strChemSep)
@@ -750,7 +750,7 @@ Public Class frmChem
                     swSpreadFile.WriteLine("Name, CASNo., Manufacturer, Location, Quantity, Per Unit")
                     Dim ci As ChemInfo
                     For Each ci In colChem
-                        swSpreadFile.WriteLine(FormatValue(ci.strName) & "," & FormatValue(ci.strCaseNo) & "," & _
+                        swSpreadFile.WriteLine(FormatValue(ci.strName) & "," & FormatValue(ci.strCASNo) & "," & _
                         FormatValue(ci.strManufacturer) & "," & FormatValue(ci.strLocation) & "," & _
                         FormatValue(ci.strAmount) & "," & FormatValue(ci.strPeriod))
                     Next
@@ -1254,8 +1254,8 @@ Public Class frmChem
 
         cnnChems = New OleDbConnection(connectString)
 
-        Dim sqlCreateDb As String = "SELECT * FROM HazPlan"
-        cmdChems = New OleDbCommand(sqlCreateDb, cnnChems)
+        Dim sqlSelect As String = "SELECT * FROM HazPlan"
+        cmdChems = New OleDbCommand(sqlSelect, cnnChems)
         Try
             cnnChems.Open()
             rdrChems = cmdChems.ExecuteReader()
@@ -1768,18 +1768,18 @@ Public Class frmChem
         '------------------------------------------------------------------------
         Dim width As Integer = dataGrid.Width
         ' The grid's DataSource must be a DataTable here.
-        Dim style As DataTable = CType(dataGrid.DataSource, DataTable)
-        Dim tableColumnCount As Integer = style.Columns.Count
-        Dim nbrDataTableColumnsInTableStyle As Integer = 0
+        Dim dtGrid As DataTable = CType(dataGrid.DataSource, DataTable)
+        Dim tableColumnCount As Integer = dtGrid.Columns.Count
+        Dim nbrVisibleColumns As Integer = 0
         Dim i As Integer
-        For i = 0 To style.Columns.Count - 1
+        For i = 0 To dtGrid.Columns.Count - 1
             If dataGrid.Columns(i).Visible Then
-                nbrDataTableColumnsInTableStyle = nbrDataTableColumnsInTableStyle + 1
+                nbrVisibleColumns = nbrVisibleColumns + 1
             End If
         Next i
 
-        Dim colWidth As Integer = CInt(width / nbrDataTableColumnsInTableStyle)
-        For i = 0 To style.Columns.Count - 1
+        Dim colWidth As Integer = CInt(width / nbrVisibleColumns)
+        For i = 0 To dtGrid.Columns.Count - 1
             dataGrid.Columns(i).Width = colWidth - 4
         Next i
     End Sub
@@ -1962,7 +1962,7 @@ Public Class frmChem
         Next
     End Sub
 
-    Private Sub txtName_KeyDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
+    Private Sub txtName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
         SetAdds(True)
         SetUpdates(True)
     End Sub
