@@ -194,7 +194,7 @@ Public Class frmChem
     ''' missing.
     ''' </summary>
     Public Sub CreateDBPaths()
-        Dim strMyDocsPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal).ToString
+        Dim strMyDocsPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
         Dim strHAZDBPath As String = strMyDocsPath & "\HazDB"
 
         If Not My.Computer.FileSystem.DirectoryExists(strHAZDBPath) Then _
@@ -1093,7 +1093,7 @@ Public Class frmChem
                 If (i <> 0) Then
                     lineBuffer(bufIndex) = ChrW(0)
                     strChemInfo(field) _
-                        = Convert.ToString(New String(lineBuffer)).Substring(0, bufIndex)
+                        = New String(lineBuffer).Substring(0, bufIndex)
                     field = field + 1
                     If (field >= strChemInfo.Length) Then
                         Exit While
@@ -1896,7 +1896,7 @@ Public Class frmChem
             ' column 1, because column 0 is hidden and a hidden cell cannot become current.
             Dim intIDNUm As Integer = AddCommon()
             'Locate the idnum in the DataGridView
-            Dim intRowNum As Integer = CInt(ReturnTableRowNum(intIDNUm))
+            Dim intRowNum As Integer = ReturnTableRowNum(intIDNUm)
 
             'Scroll to the new record position
             HazPlanDataGridView.CurrentCell = HazPlanDataGridView.Item(1, intRowNum)
@@ -1913,7 +1913,7 @@ Public Class frmChem
     ''' Returns the grid index of the row with this ID. When none matches it returns 0, so a miss
     ''' looks like the first row.
     ''' </summary>
-    Private Function ReturnTableRowNum(ByVal intIDNum As Integer) As Object
+    Private Function ReturnTableRowNum(ByVal intIDNum As Integer) As Integer
         'Locate the idnum in the DataGridView
         For intRow As Integer = 0 To HazPlanDataGridView.Rows.Count - 1
             If HazPlanDataGridView.Item(0, intRow).FormattedValue = intIDNum Then
