@@ -959,7 +959,7 @@ Public Class frmChem
 
     End Sub
 
-    Public Sub ReadChems(ByVal strReader As StreamReader, ByVal strThis As String, ByVal strFileName As String)
+    Public Sub ReadChems(ByVal srReader As StreamReader, ByVal strFirstLine As String, ByVal strFileName As String)
         Dim strLine As String
         Dim intTrueRecords As Integer = 0
         Dim blnRecordsExist As Boolean = False
@@ -970,7 +970,7 @@ Public Class frmChem
                                    "Chemicals exist!", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                     blnRecordsExist = True
                 Else
-                    strReader.Close()
+                    srReader.Close()
                     Exit Sub
                 End If
             End If
@@ -981,20 +981,20 @@ Public Class frmChem
             'If there is a name of merging other information, that data needs to be in that column
             'If name is not there, but other information is, this information is chemical info
 
-            If strThis = "" Then
+            If strFirstLine = "" Then
                 ' Any value other than Nothing lets the loop start; the actual line is taken
                 ' inside the loop.
                 strLine = "continue"
             Else
-                strLine = strThis 'Saves a disk read, I think.
+                strLine = strFirstLine 'Saves a disk read, I think.
             End If
 
             While strLine IsNot Nothing
-                If strThis <> "" Then
-                    strLine = strThis
-                    strThis = ""
+                If strFirstLine <> "" Then
+                    strLine = strFirstLine
+                    strFirstLine = ""
                 Else
-                    strLine = strReader.ReadLine
+                    strLine = srReader.ReadLine
                 End If
                 If strLine = "@End of chemicals" Or strLine Is Nothing Then
                     Exit While
@@ -1023,10 +1023,10 @@ Public Class frmChem
                 End If
             End While
 
-            strReader.Close()
-            strReader.Dispose()
-            strReader.Close()
-            strReader.Dispose()
+            srReader.Close()
+            srReader.Dispose()
+            srReader.Close()
+            srReader.Dispose()
 
             If blnRecordsExist = True Then
                 MessageBox.Show(intTrueRecords.ToString & " items were added.")
