@@ -1025,8 +1025,6 @@ Public Class frmChem
 
             srReader.Close()
             srReader.Dispose()
-            srReader.Close()
-            srReader.Dispose()
 
             If blnRecordsExist = True Then
                 MessageBox.Show(intTrueRecords.ToString & " items were added.")
